@@ -11,15 +11,17 @@ Public Class JobTests
     <Fact>
     Public Sub Start()
         IO.File.Delete(ConfigPath)
-        Using first As Process = StartApp()
+        Dim first As Process = StartApp()
+        Try
             Assert.True(WaitFor(Function() IO.File.Exists(ConfigPath) AndAlso IO.File.ReadAllText(ConfigPath).Contains("</LauncherData>"), 30))
             Assert.Empty(Saved().Elements())
             Using second As Process = StartApp()
                 Assert.True(second.WaitForExit(30000), "A second start did not exit.")
             End Using
             Assert.False(first.HasExited)
+        Finally
             first.Kill()
-        End Using
+        End Try
 
         RunUi(Sub()
                   Dim window As LauncherWindow = Launcher(Sample())
