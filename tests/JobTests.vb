@@ -208,7 +208,9 @@ Public Class JobTests
                   CallHidden(window.gamesList, "OnDoubleClick", EventArgs.Empty)
                   Answer(Reply())
                   window.ExitToolStripMenuItem1.PerformClick()
-                  Assert.Equal("DeltaLauncher can't close until the following programs are closed: " & Environment.NewLine & "sleep", Messages.Single())
+                  ' Mono names the process "sleep" or "/usr/bin/sleep".
+                  Assert.StartsWith("DeltaLauncher can't close until the following programs are closed: " & Environment.NewLine, Messages.Single())
+                  Assert.EndsWith("sleep", Messages.Single())
                   Assert.False(window.IsDisposed)
                   Assert.True(WaitFor(Function() SavedTime("Nap") = "0"))
                   window.ExitToolStripMenuItem1.PerformClick()
