@@ -107,7 +107,7 @@ Friend Module Ui
     ''' Writes games.xml anew (Nothing keeps the file there), then shows the program's main window,
     ''' its default instance as My.Application shows it, and waits until its list is loaded.
     ''' </summary>
-    Public Function Launcher(xml As XElement, Optional wait As Boolean = True) As LauncherWindow
+    Public Function Launcher(xml As XElement) As LauncherWindow
         If xml IsNot Nothing Then
             IO.File.Delete(ConfigPath)
             xml.Save(ConfigPath)
@@ -116,7 +116,7 @@ Friend Module Ui
         ' Application.StartupPath is the test host's folder here, not App.exe's.
         Field(window, "configPath") = ConfigPath
         window.Show()
-        If wait Then WaitLoaded(window)
+        WaitLoaded(window)
         Return window
     End Function
 
