@@ -194,9 +194,8 @@ Public Class LauncherWindow
         gamesList.EndUpdate()
 
         If Not String.IsNullOrEmpty(lastSelected) Then
-            ' FindItemWithText matches by prefix, so the first item whose text starts with
-            ' lastSelected is chosen.
-            Dim foundItem As ListViewItem = gamesList.FindItemWithText(lastSelected)
+            ' The item whose text is exactly lastSelected is chosen.
+            Dim foundItem As ListViewItem = gamesList.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(item) item.Text = lastSelected)
             If foundItem IsNot Nothing Then
                 gamesList.Focus()
                 foundItem.Selected = True
@@ -266,9 +265,11 @@ Public Class LauncherWindow
                 Exit Sub
             End If
 
-            ' The text is converted to a number for this comparison. The first launch of a new
+            ' A stored value that is not a whole number counts as 0. The first launch of a new
             ' title turns "-1" into "0".
-            If playtime(title) < 0 Then
+            Dim storedMinutes As Integer = 0
+            Integer.TryParse(playtime(title), storedMinutes)
+            If storedMinutes < 0 Then
                 playtime(title) = 0
             End If
             PlaytimeStatusLabel.Text = GetPlaytimeMod.GetPlaytime(title)
@@ -292,18 +293,21 @@ Public Class LauncherWindow
                         Dim endTime As DateTime = DateTime.Now
                         Dim sessionTime As TimeSpan = endTime.Subtract(startTime)
                         Me.Invoke(Sub()
+                                      ' A rename while the game runs moves its entry in
+                                      ' activeProcs, so the title is looked up by process.
+                                      title = activeProcs.First(Function(p) p.Value Is proc).Key
                                       SavePlayTime(title, sessionTime)
                                       activeProcs.Remove(title)
                                       PlaytimeStatusLabel.Text = GetPlaytimeMod.GetPlaytime(title)
                                   End Sub)
                         proc.Dispose()
                     End Sub
-                    ' Start runs before the Add, so a launch that throws never leaves the title in
-                    ' activeProcs.
-                    proc.Start()
-
-                    'If no error, add to dictionary of active processes for later use
-                    activeProcs.Add(title, proc)
+                    ' Start runs before the Add, so a launch that throws, or that starts no new
+                    ' process, never leaves the title in activeProcs.
+                    If proc.Start() Then
+                        'If a process started, add to dictionary of active processes for later use
+                        activeProcs.Add(title, proc)
+                    End If
 
                 Catch ex As Exception
                     SystemSounds.Beep.Play()
@@ -479,13 +483,17 @@ Public Class LauncherWindow
                         Exit Sub
                     End If
 
-                    ' A rename carries the minutes over to the new key, then the old key is
-                    ' dropped from all three dictionaries.
+                    ' A rename carries the minutes and a running process over to the new key,
+                    ' then the old key is dropped from all three dictionaries.
                     Dim oldPlaytime As String = If(playtime.ContainsKey(selectedTitle), playtime(selectedTitle), "0")
                     gamePaths.Remove(selectedTitle)
                     gameArgs.Remove(selectedTitle)
                     playtime.Remove(selectedTitle)
                     playtime(newTitle) = oldPlaytime
+                    If activeProcs.ContainsKey(selectedTitle) Then
+                        activeProcs(newTitle) = activeProcs(selectedTitle)
+                        activeProcs.Remove(selectedTitle)
+                    End If
                 End If
 
                 gamePaths(newTitle) = newPath

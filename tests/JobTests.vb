@@ -50,7 +50,8 @@ Public Class JobTests
     <Fact>
     Public Sub Launch()
         RunUi(Sub()
-                  Dim window As LauncherWindow = Launcher(<LauncherData><Game><Title>Alpha</Title><Path><%= Game %></Path><Args>-x 1</Args><PlayTime>-1</PlayTime></Game></LauncherData>)
+                  Dim window As LauncherWindow = Launcher(<LauncherData><Game><Title>Alpha</Title><Path><%= Game %></Path><Args>-x 1</Args><PlayTime>-1</PlayTime></Game>
+                                                              <Game><Title>Blank</Title><Path><%= Game %></Path><PlayTime></PlayTime></Game></LauncherData>)
                   Ui.SelectTitle(window, "Alpha")
                   CallHidden(window.gamesList, "OnDoubleClick", EventArgs.Empty)
                   Assert.Equal("Played for 0 minutes.", window.PlaytimeStatusLabel.Text)
@@ -62,6 +63,11 @@ Public Class JobTests
                   Assert.Equal("-1", SavedTime("Alpha"))
                   IO.File.WriteAllText(Game & ".stop", "")
                   Assert.True(WaitFor(Function() SavedTime("Alpha") = "0"))
+
+                  ' A playtime that is not a number counts as 0.
+                  Ui.SelectTitle(window, "Blank")
+                  CallHidden(window.gamesList, "OnDoubleClick", EventArgs.Empty)
+                  Assert.True(WaitFor(Function() SavedTime("Blank") = "0"))
               End Sub)
     End Sub
 
@@ -117,6 +123,21 @@ Public Class JobTests
                   Assert.Equal({"Beta", "Gamma"}, Titles(window).OrderBy(Function(t) t))
                   Assert.Equal("125", SavedTime("Gamma"))
                   Assert.Equal("Gamma", window.gamesList.SelectedItems(0).Text)
+
+                  ' A rename while the game runs keeps it running under the new title.
+                  CallHidden(window.gamesList, "OnDoubleClick", EventArgs.Empty)
+                  Answer(Dialog(Sub(d)
+                                    d.TitleBox.Text = "Delta"
+                                    d.OKButton.PerformClick()
+                                End Sub), Reply())
+                  window.EditToolStripMenuItem.PerformClick()
+                  WaitLoaded(window)
+                  CallHidden(window.gamesList, "OnKeyUp", New KeyEventArgs(Keys.Enter))
+                  Assert.Equal("This title is already running!", Messages.Last())
+                  IO.File.WriteAllText(Game & ".stop", "")
+                  Assert.True(WaitFor(Function() DirectCast(Field(window, "activeProcs"), IDictionary).Count = 0))
+                  Assert.Equal({"Beta", "Delta"}, window.playtime.Keys.OrderBy(Function(t) t))
+                  Assert.Equal("125", SavedTime("Delta"))
               End Sub)
     End Sub
 
