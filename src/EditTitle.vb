@@ -87,7 +87,7 @@ Public Class EditTitle
             MessageBox.Show("The specified path does not exist.",
                             "Damn!")
 
-        ElseIf String.Equals(PathBox.Text,
+        ElseIf String.Equals(targetPath,
                              Application.ExecutablePath,
                              StringComparison.OrdinalIgnoreCase) Then
             ' The path names the launcher's own executable, compared without regard to case.

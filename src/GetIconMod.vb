@@ -16,7 +16,9 @@ Module GetIconMod
 
             Using associatedIcon As Icon = Icon.ExtractAssociatedIcon(exePath)
                 If associatedIcon IsNot Nothing Then
-                    Return New Bitmap(associatedIcon.ToBitmap())
+                    Using iconBitmap As Bitmap = associatedIcon.ToBitmap()
+                        Return New Bitmap(iconBitmap)
+                    End Using
                 End If
             End Using
 
