@@ -13,12 +13,12 @@ public static class RunLogStore
     private const int KeepRuns = 10;
     private const string Prefix = "game-", Suffix = ".log";
 
-    /// <summary>Fresh per-run log path: <c>logs/game-&lt;yyyyMMdd-HHmmss&gt;-&lt;channel&gt;.log</c>.</summary>
+    /// <summary>Fresh per-run log path: <c>logs/game-&lt;yyyyMMdd-HHmmss-fff&gt;-&lt;channel&gt;.log</c>.</summary>
     public static string NewRunLogPath(string channel)
     {
         // The zero-padded, fixed-width stamp comes before the channel, so an ordinal sort on the
-        // file name is chronological. Two launches in the same second get the same path.
-        string stamp = DateTime.Now.ToString("yyyyMMdd-HHmmss");
+        // file name is chronological. The milliseconds keep two launches in one second apart.
+        string stamp = DateTime.Now.ToString("yyyyMMdd-HHmmss-fff");
         string safeChannel = SanitizeChannel(channel);
         return Path.Combine(LauncherPaths.LogsDir(), $"{Prefix}{stamp}-{safeChannel}{Suffix}");
     }

@@ -63,11 +63,12 @@ public sealed class ZstdDelta
         }
 
         using (proc)
+        // Cancelling kills the zstd process, so it stops writing the output file.
+        using (ct.Register(() => { try { proc.Kill(); } catch { } }))
         {
             // Stderr is drained before waiting for exit, so a full stderr pipe cannot block zstd
             // and stall the wait.
             string stderr = await proc.StandardError.ReadToEndAsync(ct).ConfigureAwait(false);
-            // Cancelling ends these awaits but does not terminate the zstd process.
             await proc.WaitForExitAsync(ct).ConfigureAwait(false);
             // Any non-zero exit throws, with zstd's trimmed stderr as the message.
             if (proc.ExitCode != 0)
