@@ -27,7 +27,7 @@ public static class RunLogStore
     public static string? LatestRunLog()
     {
         // All paths share the directory and prefix, so the stamp decides the order. The channel
-        // only breaks ties within the same second.
+        // only breaks ties within the same millisecond.
         try { return RunLogs().OrderByDescending(p => p, StringComparer.Ordinal).FirstOrDefault(); }
         catch { return null; }
     }
