@@ -115,13 +115,13 @@ Public Class EditTitle
     Private Sub PathBox_DoubleClick(sender As Object, e As EventArgs) _
         Handles PathBox.DoubleClick
 
-        Using saveFileDialog As New OpenFileDialog
-            With saveFileDialog
+        Using openFileDialog As New OpenFileDialog
+            With openFileDialog
                 .Filter = "Executables (*.exe)|*.exe|All Files (*.*)|*.*"
                 .Title = "Select Program"
             End With
 
-            If saveFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If openFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Dim oldFilename As String = String.Empty
                 If Me.PathBox.Text IsNot Nothing AndAlso Me.PathBox.Text.Trim <> String.Empty Then
                     Try
@@ -131,14 +131,14 @@ Public Class EditTitle
                     End Try
                 End If
 
-                Me.PathBox.Text = saveFileDialog.FileName
+                Me.PathBox.Text = openFileDialog.FileName
 
                 If CurrentMode = FormMode.AddEntry Then
                     Dim currentTitle As String = If(Me.TitleBox.Text, "").Trim
                     ' A typed title is kept; it is replaced only while blank or still equal to the
                     ' old file name, e.g. "foo" from foo.exe becomes "bar" after choosing bar.exe.
                     If currentTitle = String.Empty OrElse currentTitle = oldFilename Then
-                        Me.TitleBox.Text = Path.GetFileNameWithoutExtension(saveFileDialog.FileName)
+                        Me.TitleBox.Text = Path.GetFileNameWithoutExtension(openFileDialog.FileName)
                     End If
                 End If
             End If
