@@ -219,7 +219,6 @@ Public Class LauncherWindow
     Private Sub gamesList_SelectedIndexChanged(sender As Object, e As EventArgs) Handles gamesList.SelectedIndexChanged
         If gamesList.SelectedItems.Count > 0 Then
             Dim title As String = gamesList.SelectedItems(0).Text
-            Dim minutesPlayed As Integer = 0
             EditToolStripMenuItem.Enabled = True
             PlaytimeStatusLabel.Text = GetPlaytimeMod.GetPlaytime(title)
         Else
