@@ -32,7 +32,7 @@ Public Class LauncherWindow
 
     Private Sub LauncherWindow_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.DeltaIcon
-        Dim defaultXml As String = "<?xml version=" + Chr(34) + "1.0" + Chr(34) + " encoding=" + Chr(34) + "utf-8" + Chr(34) + "?>" + Environment.NewLine +
+        Dim defaultXml As String = "<?xml version=" + ControlChars.Quote + "1.0" + ControlChars.Quote + " encoding=" + ControlChars.Quote + "utf-8" + ControlChars.Quote + "?>" + Environment.NewLine +
         "<LauncherData>" + Environment.NewLine +
         "</LauncherData>"
         Dim shouldCreate As Boolean = False
