@@ -17,9 +17,7 @@ Public Class About
 
         Dim Epoch As New DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)
         ' The result is UTC and is shown unconverted.
-        Dim LinkTime As DateTime = Epoch.AddSeconds(SecondsSince1970)
-
-        Return LinkTime
+        Return Epoch.AddSeconds(SecondsSince1970)
     End Function
     Private Sub About_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Version.Text = "Insider Preview"
