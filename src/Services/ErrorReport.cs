@@ -44,10 +44,9 @@ public static class ErrorReport
             Assembly asm = typeof(ErrorReport).Assembly;
             // Prefers the informational version, which can carry a suffix beyond the numeric form;
             // falls back to the assembly version, then "unknown".
-            string v = asm.GetCustomAttribute<AssemblyInformationalVersionAttribute>()?.InformationalVersion
+            return asm.GetCustomAttribute<AssemblyInformationalVersionAttribute>()?.InformationalVersion
                     ?? asm.GetName().Version?.ToString()
                     ?? "unknown";
-            return v;
         }
         catch { return "unknown"; }
     }
